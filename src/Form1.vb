@@ -150,7 +150,7 @@ Public Class Form1
             ' the end of the function.
             If fs.Length = Nothing Then Return Nothing
             Dim rdbyte(fs.Length - 1) As Byte 'Byte型配列
-            fs.Read(rdbyte, 0, fs.Length - 1) 'ファイルを読み込む
+            fs.Read(rdbyte, 0, fs.Length) 'ファイルを読み込む
 
             fs.Close()
             ' The unused tail of sendbyte stays zero and decodes to NUL characters. createDatum
@@ -448,7 +448,7 @@ Public Class Form1
     Private Function getFilename(ByVal fileName As String) As String
         ' Captures the last path segment without its final extension, so "dir\a.b.txt" gives
         ' "a.b". A name with no extension does not match and gives an empty string.
-        Dim rgex As New System.Text.RegularExpressions.Regex("([^\\]+)\.\w+$", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
+        Dim rgex As New System.Text.RegularExpressions.Regex("([^\\/]+)\.\w+$", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
         Dim mc As System.Text.RegularExpressions.Match = rgex.Match(fileName)
         Return mc.Groups(1).Value
     End Function
