@@ -162,7 +162,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Sub Version_ShowsFrmRightOverForm1()
+    Sub Version_ShowsTheVersionDialog()
         WithForm(Sub(f)
                      Dim said As List(Of String) = Answer(Sub() f.バージョンAToolStripMenuItem.PerformClick(), OK)
                      Assert.Equal(1, said.Count)
