@@ -146,9 +146,12 @@ Public Class Form1
                                 ByVal distanceByte As Int16, ByVal coadType As Int16) As String
         If File.Exists(fileName) Then
             Dim fs As New System.IO.FileStream(fileName, IO.FileMode.Open, IO.FileAccess.Read) 'ファイルを開く
-            ' A zero-length file returns Nothing. A missing file also returns Nothing, by reaching
-            ' the end of the function.
-            If fs.Length = Nothing Then Return Nothing
+            ' A zero-length file returns an empty string. A missing file returns Nothing, by
+            ' reaching the end of the function.
+            If fs.Length = Nothing Then
+                fs.Close()
+                Return ""
+            End If
             Dim rdbyte(fs.Length - 1) As Byte 'Byte型配列
             fs.Read(rdbyte, 0, fs.Length) 'ファイルを読み込む
 
@@ -162,9 +165,9 @@ Public Class Form1
             ' Copies at most distanceByte bytes starting at offset topByte. Leading zero bytes are
             ' skipped, the first non-zero byte starts the copy and the next zero byte ends it.
             ' Example: topByte 10, distanceByte 4 and bytes 00 41 42 00 at offsets 10 to 13 give
-            ' sendbyte 41 42 00 00. An offset past the end of the file raises an exception, so
-            ' topByte + distanceByte must stay within the file length.
-            For i As Int16 = topByte To topByte - 1 + distanceByte
+            ' sendbyte 41 42 00 00. Offsets past the end of the file are not read, so a short
+            ' file gives only the bytes it holds.
+            For i As Int16 = topByte To Math.Min(topByte - 1 + distanceByte, rdbyte.Length - 1)
                 If rdbyte(i) <> 0 And ln = False Then
                     ln = True
                     sendbyte(un) = rdbyte(i)
@@ -188,7 +191,7 @@ Public Class Form1
             Else
                 strRetorn = ""
             End If
-            Return strRetorn
+            Return strRetorn.Replace(vbCrLf, " ").Replace(vbCr, " ").Replace(vbLf, " ")
         End If
     End Function
 

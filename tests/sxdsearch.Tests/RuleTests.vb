@@ -45,13 +45,15 @@ Public Class RuleTests
     End Sub
 
     <Fact>
-    Sub Index_TitleEndingAtTheEndOfTheFile_KeepsItsLastByte()
+    Sub Index_WindowReachingOrPassingTheEndOfTheFile_ReadsTheBytesThere()
         Dim dir As String = Folder("txt")
         Put(Path.Combine(dir, "a.txt"), "abcdefghijklmnopqrst", 0)
+        Put(Path.Combine(dir, "b.txt"), "pear", 0)
+        IO.File.WriteAllBytes(Path.Combine(dir, "c.txt"), {})
         WithForm(Sub(f)
                      Ready(f, "txt")
                      Index(f, dir, OK, OK, OK)
-                     Assert.Equal({"a abcdefghijklmnopqrst"}, Rows(f))
+                     Assert.Equal({"a abcdefghijklmnopqrst", "b pear", "c "}, Rows(f))
                  End Sub)
     End Sub
 
