@@ -314,13 +314,13 @@ Public Class Form1
         ' ArrayList.Sort orders the entries by fileProp's IComparable implementation. That
         ' ordering fixes the row order of both the list and the cache.
         fileProps.Sort()
-        ProgressBar1.Maximum = filesArry.Count
 
         ' When no files are found, fileProfs keeps the previous load and no cache is written.
         If filesArry.Count = 0 Then
             MessageBox.Show("選択されている形式のデータが見当たりません", "シークエラー", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Exit Sub
         End If
+        ProgressBar1.Maximum = filesArry.Count
 
         ReDim fileProfs(filesArry.Count - 1)
         For Each fProp In fileProps

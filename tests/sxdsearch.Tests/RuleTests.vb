@@ -34,12 +34,17 @@ Public Class RuleTests
     End Sub
 
     <Fact>
-    Sub Index_NoMatchingFiles_SaysSoAndWritesNoCache()
+    Sub Index_NoMatchingFiles_SaysSoWritesNoCacheAndKeepsTheLastLoadSearchable()
+        Dim loaded As String = Folder("txt", "a", "apple")
         Dim dir As String = Folder("dat", "a", "apple")
         WithForm(Sub(f)
                      Ready(f, "txt")
+                     Index(f, loaded, OK, OK, OK)
                      Dim said As List(Of String) = Index(f, dir, OK, OK, OK, OK)
                      Assert.Equal("選択されている形式のデータが見当たりません", said.Last)
+                     f.TextBox1.Text = "apple"
+                     f.Button2.PerformClick()
+                     Assert.Equal({"a apple"}, Rows(f))
                  End Sub)
         Assert.False(IO.File.Exists(Path.Combine(dir, "datum.sh")))
     End Sub
