@@ -635,13 +635,12 @@ Public Class Form1
         Dim FLG As Int16
         RichTextBox1.Focus()
         Dim lineStrs() As String = RichTextBox1.Lines
-        For pnts As Int16 = 0 To lineStrs.Length
+        For pnts As Int16 = 0 To lineStrs.Length - 1
             FLG = FLG + lineStrs(pnts).Length
             If FLG >= 20 Then
                 trunI = FLG - lineStrs(pnts).Length
                 Exit For
             End If
-            pnts = pnts + 1
         Next
         RichTextBox1.Select(trunI, 0)
         RichTextBox1.ScrollToCaret()
@@ -729,7 +728,7 @@ Public Class Form1
         If fileProfs Is Nothing Then
             Exit Sub
         End If
-        TextBox1.Text = (New System.Text.RegularExpressions.Regex("[ |　]+")).Replace(TextBox1.Text, " ")
+        TextBox1.Text = (New System.Text.RegularExpressions.Regex("[ 　]+")).Replace(TextBox1.Text, " ")
         ' Half-width katakana in the query are widened the same way as the titles were at load, so
         ' both sides compare in full-width form.
         TextBox1.Text = System.Text.RegularExpressions.Regex.Replace(TextBox1.Text, "[\uFF61-\uFF9F]+", AddressOf ReplaceCC)
