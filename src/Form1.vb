@@ -344,7 +344,7 @@ Public Class Form1
         ' The cache text starts with the folder path on its own line, then one line per file as
         ' "fn:tm: :title: : :". Split on ":" that gives the name at index 0, the date at 1, a
         ' space at 2 and the title at 3, which is what readDatum reads back. A title that holds
-        ' ":" is cut at that colon on reload.
+        ' ":" spans more fields, which readDatum joins again.
         Dim prStr As String = tergetFolder
         Dim poStr As String
         Dim fsubFlg As Boolean = False
@@ -409,7 +409,7 @@ Public Class Form1
             ' The cache holds no path, so fp is empty for reloaded entries. Opening a file
             ' rebuilds the path from tergetFolder, fn and the current extension instead.
             fileProfs(lp - 1).fp = ""
-            fileProfs(lp - 1).tn = fstr(3)
+            fileProfs(lp - 1).tn = String.Join(":", fstr, 3, fstr.Length - 6)
             fileProfs(lp - 1).fn = fstr(0)
             fileProfs(lp - 1).tm = fstr(1)
             ProgressBar1.Value += 1

@@ -48,7 +48,7 @@ Public Class JobTests
 
     <Fact>
     Sub ReuseCache_YesListsTheCachedRows()
-        Dim dir As String = Folder("txt", "a", "cached", "b", "two" & vbCrLf & "lines")
+        Dim dir As String = Folder("txt", "a", "re: cached", "b", "two" & vbCrLf & "lines")
         WithForm(Sub(f)
                      Ready(f, "txt")
                      Index(f, dir, OK, OK, OK)
@@ -56,7 +56,7 @@ Public Class JobTests
                      Dim said As List(Of String) = Index(f, dir, OK, OK, DialogResult.Yes)
                      Assert.Equal(3, said.Count)
                      Assert.Contains("既存のデータを使いますか", said(2))
-                     Assert.Equal({"a cached", "b two lines"}, Rows(f))
+                     Assert.Equal({"a re: cached", "b two lines"}, Rows(f))
                  End Sub)
     End Sub
 
