@@ -88,7 +88,6 @@ Public Class Form1
 
     Private Sub closingOperate(ByVal e)
         Dim rVal As Int16
-        Dim closeFLg As Boolean = False
         rVal = MsgBox("終了しますか？", MsgBoxStyle.OkCancel, nicName)
         ' MsgBox returns 1 for OK. The window bounds are saved before End stops the application.
         If rVal = 1 Then
@@ -98,10 +97,7 @@ Public Class Form1
             SaveSetting(appName, "form_pos", "height", Me.Height)
             End
         Else
-            ' closeFLg is never changed, so any answer but OK cancels the close.
-            If closeFLg = False Then
-                e.Cancel = True
-            End If
+            e.Cancel = True
         End If
     End Sub
 
@@ -338,8 +334,7 @@ Public Class Form1
             Application.DoEvents()
         Next
 
-        Dim ShowDatum As profileDatum() = fileProfs
-        listShow(ShowDatum)
+        listShow(fileProfs)
 
         ' The cache text starts with the folder path on its own line, then one line per file as
         ' "fn:tm: :title: : :". Split on ":" that gives the name at index 0, the date at 1, a
@@ -347,8 +342,6 @@ Public Class Form1
         ' ":" spans more fields, which readDatum joins again.
         Dim prStr As String = tergetFolder
         Dim poStr As String
-        Dim fsubFlg As Boolean = False
-        crSet = 0
         For crSet = 0 To fileProfs.Length - 1
             poStr = fileProfs(crSet).tn.Replace(vbNullChar, "")
             If prStr = "" Then
@@ -383,9 +376,7 @@ Public Class Form1
     '引数 (IN)   :タイトルのテキスト読み込み
     '--------------------------------------------------------
     Private Function ReplaceCC(ByVal m As System.Text.RegularExpressions.Match) As String
-        Dim str As String = m.ToString()
-        str = StrConv(str, VbStrConv.Wide)
-        Return str
+        Return StrConv(m.ToString(), VbStrConv.Wide)
     End Function
 
     '--------------------------------------------------------
@@ -404,7 +395,6 @@ Public Class Form1
         ' bound. A cache of 11 lines gives 10 entries.
         ReDim fileProfs(csv.Length - 1 - 1)
         For lp As Int16 = 1 To csv.Length - 1
-            fstr = Nothing
             fstr = csv(lp).Split(":")
             ' The cache holds no path, so fp is empty for reloaded entries. Opening a file
             ' rebuilds the path from tergetFolder, fn and the current extension instead.
@@ -415,8 +405,7 @@ Public Class Form1
             ProgressBar1.Value += 1
             Application.DoEvents()
         Next
-        Dim ShowDatum As profileDatum() = fileProfs
-        listShow(ShowDatum)
+        listShow(fileProfs)
         ProgressBar1.Value = 0
         ProgressBar1.Visible = False
     End Sub
@@ -427,12 +416,9 @@ Public Class Form1
     '戻り値      :読み込んだファイルを一行づつの文字列配列
     '--------------------------------------------------------
     Private Function readFile(ByVal fileName As String) As String()
-        Dim tergetFolder As String = fileName
-        Dim unicods As System.Text.Encoding
         Dim lines() As String
-        If File.Exists(tergetFolder) Then
-            unicods = System.Text.Encoding.GetEncoding(932)
-            lines = File.ReadAllLines(tergetFolder, unicods)
+        If File.Exists(fileName) Then
+            lines = File.ReadAllLines(fileName, System.Text.Encoding.GetEncoding(932))
             ' A final empty line is dropped so that readDatum does not count it as an entry.
             If lines(lines.Length - 1) = "" Then
                 ReDim Preserve lines(lines.Length - 1 - 1)
@@ -843,7 +829,6 @@ Public Class Form1
     Private Sub 終了QToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 終了QToolStripMenuItem.Click
 
         Dim rVal As Int16
-        Dim closeFLg As Boolean = False
 
         rVal = MsgBox("終了しますか？", MsgBoxStyle.OkCancel, nicName)
         If rVal = 1 Then
