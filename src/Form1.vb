@@ -89,8 +89,8 @@ Public Class Form1
     Private Sub closingOperate(ByVal e)
         Dim rVal As Int16
         rVal = MsgBox("終了しますか？", MsgBoxStyle.OkCancel, nicName)
-        ' MsgBox returns 1 for OK. The window bounds are saved before End stops the application.
-        If rVal = 1 Then
+        ' The window bounds are saved before End stops the application.
+        If rVal = MsgBoxResult.Ok Then
             SaveSetting(appName, "form_pos", "top", Me.Top)
             SaveSetting(appName, "form_pos", "left", Me.Left)
             SaveSetting(appName, "form_pos", "width", Me.Width)
@@ -144,7 +144,7 @@ Public Class Form1
             Dim fs As New System.IO.FileStream(fileName, IO.FileMode.Open, IO.FileAccess.Read) 'ファイルを開く
             ' A zero-length file returns an empty string. A missing file returns Nothing, by
             ' reaching the end of the function.
-            If fs.Length = Nothing Then
+            If fs.Length = 0 Then
                 fs.Close()
                 Return ""
             End If
@@ -831,7 +831,7 @@ Public Class Form1
         Dim rVal As Int16
 
         rVal = MsgBox("終了しますか？", MsgBoxStyle.OkCancel, nicName)
-        If rVal = 1 Then
+        If rVal = MsgBoxResult.Ok Then
             SaveSetting(appName, "form_pos", "top", Me.Top)
             SaveSetting(appName, "form_pos", "left", Me.Left)
             SaveSetting(appName, "form_pos", "width", Me.Width)
