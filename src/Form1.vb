@@ -734,8 +734,8 @@ Public Class Form1
         ' fileProfs.Length, so the increments stay in range.
         For lps As Int16 = 0 To fileProfs.Length - 1
             serchFLG = False
-            For titleLenth As Int16 = 0 To serchStr.Length - 1
-                If fileProfs(lps).tn.IndexOf(serchStr(titleLenth)) < 0 Then
+            For wordIndex As Int16 = 0 To serchStr.Length - 1
+                If fileProfs(lps).tn.IndexOf(serchStr(wordIndex)) < 0 Then
                     serchFLG = False
                     Exit For
                 Else
