@@ -4,7 +4,7 @@ Imports Microsoft.Win32
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
-''' <summary>One test a job of ../shared/JOBS.md, through Form1 as a user runs it.</summary>
+''' <summary>One test for each thing a user does with the program, through Form1 as a user runs it.</summary>
 Public Class JobTests
     Const OK As DialogResult = DialogResult.OK
 
